@@ -5,8 +5,8 @@ Imports System.Windows.Forms
 Imports Xunit
 
 Public Class Form4Tests
+    Private Shared ReadOnly ServerPort As Integer = FreePort()
     Private Shared ReadOnly Listener As HttpListener = StartServer()
-    Private Shared ReadOnly ServerPort As Integer = CType(Listener.Prefixes.First().Split(":"c)(2).TrimEnd("/"c), Integer)
     Private Shared ReadOnly Form1 As GeneradorTablasMultiplicar.Form1 = GeneradorTablasMultiplicar.My.MyProject.Forms.Form1
 
     Private Shared Function FreePort() As Integer
@@ -18,7 +18,7 @@ Public Class Form4Tests
 
     Private Shared Function StartServer() As HttpListener
         Dim server As New HttpListener()
-        server.Prefixes.Add("http://*:" & FreePort() & "/")
+        server.Prefixes.Add("http://*:" & ServerPort & "/")
         server.Start()
         Dim serve As New Threading.Thread(
             Sub()
