@@ -24,8 +24,7 @@ Public Class Form4Tests
             Sub()
                 Do
                     Dim ctx = server.GetContext()
-                    Dim body = Encoding.UTF8.GetBytes(If(ctx.Request.Url.AbsolutePath = "/tablas/tablas.asact", "3.0http://updates.example/descargas/tablas.zip", ""))
-                    ctx.Response.StatusCode = If(body.Length = 0, 404, 200)
+                    Dim body = Encoding.UTF8.GetBytes("3.0http://updates.example/descargas/tablas.zip")
                     ctx.Response.OutputStream.Write(body, 0, body.Length)
                     ctx.Response.Close()
                 Loop
