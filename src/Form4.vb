@@ -25,9 +25,13 @@ Public Class Form4
             Dim req As WebRequest = WebRequest.Create(url)
             Dim resp As WebResponse = req.GetResponse
             Dim str As System.IO.StreamReader = New System.IO.StreamReader(resp.GetResponseStream())
-            datos = str.ReadToEnd
-            str.Close()
-            resp.Close()
+            Try
+                datos = str.ReadToEnd
+            Catch ex As Exception
+            Finally
+                str.Close()
+                resp.Close()
+            End Try
         End If
         If Form1.IdiomaEspañolToolStripMenuItem.Text = "Language: English" Then
             Me.Text = "New update available"
@@ -35,7 +39,7 @@ Public Class Form4
         ElseIf Form1.IdiomaEspañolToolStripMenuItem.Text = "Idioma: Español" Then
             Label1.Text = "Versión " + datos.Substring(0, 3) + " disponible para descargar!"
         End If
-        LinkLabel1.Text = Replace(datos, datos.Substring(0, 3), "")
+        LinkLabel1.Text = Replace(datos, datos.Substring(0, 3), "", 1, 1)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
