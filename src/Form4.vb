@@ -4,11 +4,11 @@ Imports System.IO
 Public Class Form4
     Function conexiondisponible(ByVal proburl) As Boolean
         Dim req As WebRequest
-        Dim valor As WebResponse
+        Dim resp As WebResponse
         req = WebRequest.Create(New Uri(proburl))
         Try
-            valor = req.GetResponse
-            valor.Close()
+            resp = req.GetResponse
+            resp.Close()
             req = Nothing
             Return True
         Catch ex As Exception
