@@ -24,7 +24,7 @@ Public Class Form4
             Dim url As String = "http://updates.example/tablas/tablas.asact"
             Dim req As WebRequest = WebRequest.Create(url)
             Dim resp As WebResponse = req.GetResponse
-            Dim str As System.IO.StreamReader = New System.IO.StreamReader(resp.GetResponseStream())
+            Dim str As StreamReader = New StreamReader(resp.GetResponseStream())
             Try
                 datos = str.ReadToEnd
             Catch ex As Exception
